@@ -47,8 +47,8 @@ static class Program {
             .ToLookup(part => part[0], part => part.Length > 1 ? Uri.UnescapeDataString(part[1].Replace('+', ' ')) : "");
         string q = parameters["q"].FirstOrDefault() ?? "";
         int.TryParse(parameters["start"].FirstOrDefault(), out int start);
-        var found = !q.StartsWith("link:") ? new string[0][]
-            : pages.Where(page => page[2].Split(' ').Any(link => Normalize(link) == Normalize(q.Substring(5)))).ToArray();
+        string address = q.StartsWith("link:") ? Normalize(q.Substring(5)) : null;
+        var found = pages.Where(page => page[2].Split(' ').Any(link => Normalize(link) == address)).ToArray();
         if (found.Length == 0) return "<html><body><p>Your search did not match any documents.</p></body></html>";
         var html = new StringBuilder("<html><body><div id=\"ires\"><ol><li>");
         foreach (var page in found.Skip(start).Take(10))
