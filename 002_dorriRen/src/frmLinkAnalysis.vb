@@ -496,10 +496,10 @@ Public Class frmLinkAnalysis
             lblNumShow.Text = "Showing " & lvwLinks.Items.Count.ToString() & " links!"
 
 
-            ' Val reads the label's leading number, and "No info found" gives 0. When that number
-            ' is no more than the rows listed, Next is disabled and the label shows the listed
-            ' count instead.
-            If Val(lblTotalLinks.Text.Replace("Showing results for ", "")) <= lvwLinks.Items.Count Then
+            ' Val reads the label's leading number once its thousands separators are removed, and
+            ' "No info found" gives 0. When that number is no more than the rows listed, Next is
+            ' disabled and the label shows the listed count instead.
+            If Val(lblTotalLinks.Text.Replace("Showing results for ", "").Replace(",", "")) <= lvwLinks.Items.Count Then
                 lnkNext.Enabled = False
                 lblTotalLinks.Text = lvwLinks.Items.Count.ToString
             End If

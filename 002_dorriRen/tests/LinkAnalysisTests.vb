@@ -93,6 +93,21 @@ Public Class LinkAnalysisTests
     End Sub
 
     <Fact>
+    Public Sub ATotalWithAThousandsSeparatorKeepsNextEnabled()
+        Dim frm As frmLinkAnalysis = OpenAndWait("http://www.bikeshop.example/")
+        Dim page As String = IO.Path.Combine(IO.Path.GetTempPath(), "dorriRen-results.html")
+        IO.File.WriteAllText(page, "<div id=""ires""><ol><li><div><div><a href=""http://a.example/"">A</a></div></div></li></ol></div>" &
+                             "<div id=""resultStats"">About 1,230 results (0.20 seconds)</div>")
+
+        ' Retry asks for the total again; the page navigated to next replaces its search.
+        frm.btnGetLinks.PerformClick()
+        frm.webBrowser.Navigate(New Uri(page))
+        Assert.True(WaitFor(Function() frm.lvwLinks.Items.Count = 1 AndAlso frm.btnGetLinks.Enabled))
+        Assert.Equal("1,230 results", frm.lblTotalLinks.Text)
+        Assert.True(frm.lnkNext.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub NextAppendsPagesUntilAllAreListed()
         Dim frm As frmLinkAnalysis = OpenAndWait("http://www.bikeshop.example/")
 
