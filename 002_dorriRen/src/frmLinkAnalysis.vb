@@ -113,7 +113,7 @@ Public Class frmLinkAnalysis
 
             ' Create the link for the search request for the 
             ' search term and the start index
-            Dim search As String = "http://www.google.com/search?q=link%3a" & mCampaign.MainURL & "&start=" & strPage & "&sa=N"
+            Dim search As String = "http://www.google.com/search?q=link%3a" & Uri.EscapeDataString(mCampaign.MainURL) & "&start=" & strPage & "&sa=N"
             ' The wait cursor stays until GetLinksFromHTML finishes or fails.
             Me.Cursor = Cursors.WaitCursor
 
@@ -237,9 +237,10 @@ Public Class frmLinkAnalysis
             Dim sr As SearchResult
             Dim lvi As ListViewItem
 
-            ' Next and the page number appear only when this page produced rows.
+            ' Next and the page number appear only when this page produced rows, Previous only after page 1.
             If mResultsCol.Count > 0 Then
                 lnkNext.Visible = True
+                lnkPrevious.Visible = mCurrentPage > 1
                 lblPage.Visible = True
 
                 For Each sr In mResultsCol
@@ -339,7 +340,8 @@ Public Class frmLinkAnalysis
         Try
             If (mCurrentPage > 1) Then
                 mCurrentPage = mCurrentPage - 1
-                RetrieveLinks()
+                ' Reloads like Retry, so the earlier page replaces the list instead of being appended.
+                btnGetLinks_Click(sender, e)
                 lblPage.Text = mCurrentPage.ToString
             End If
         Catch ex As Exception
@@ -483,6 +485,7 @@ Public Class frmLinkAnalysis
 
                     'Enable next/previous
                     lnkNext.Enabled = True
+                    lnkPrevious.Enabled = True
                 Else
                     lblTotalLinks.Text = "No info found"
                     lnkNext.Enabled = False
