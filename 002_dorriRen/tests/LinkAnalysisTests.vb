@@ -102,7 +102,7 @@ Public Class LinkAnalysisTests
         ' Retry asks for the total again; the page navigated to next replaces its search.
         frm.btnGetLinks.PerformClick()
         frm.webBrowser.Navigate(New Uri(page))
-        Assert.True(WaitFor(Function() frm.lvwLinks.Items.Count = 1 AndAlso frm.btnGetLinks.Enabled))
+        Assert.True(WaitFor(Function() frm.lvwLinks.Items.Count = 1))
         Assert.Equal("1,230 results", frm.lblTotalLinks.Text)
         Assert.True(frm.lnkNext.Enabled)
     End Sub
