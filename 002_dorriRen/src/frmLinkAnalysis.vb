@@ -219,8 +219,7 @@ Public Class frmLinkAnalysis
     ''' GetLinksFromHTML stops the timer so the deferred run is cancelled.
     ''' </summary>
     Private Sub webBrowser_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles webBrowser.DocumentCompleted
-        Dim localPath As String = TryCast(sender, System.Windows.Forms.WebBrowser).Url.AbsolutePath
-        If e.Url.AbsolutePath <> localPath Then
+        If e.Url.AbsolutePath <> webBrowser.Url.AbsolutePath Then
             tmrGetBrowserData.Enabled = True
             tmrGetBrowserData.Stop()
             tmrGetBrowserData.Start()
