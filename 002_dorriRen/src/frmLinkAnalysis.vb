@@ -411,18 +411,18 @@ Public Class frmLinkAnalysis
                 Next
 
                 UpdateBar()
-                For Each olElement As HtmlElement In linkCruncherBody.GetElementsByTagName("li")
-                    linkCruncher = olElement
+                For Each liElement As HtmlElement In linkCruncherBody.GetElementsByTagName("li")
+                    linkCruncher = liElement
                     Exit For
                 Next
 
                 UpdateBar()
 
                 Dim searchitem As SearchResult
-                For Each liElement As HtmlElement In linkCruncher.GetElementsByTagName("div")
+                For Each divElement As HtmlElement In linkCruncher.GetElementsByTagName("div")
                     ' Reset per row so a title or URL from the previous row cannot carry over.
                     searchitem = Nothing
-                    For Each div As HtmlElement In liElement.GetElementsByTagName("div")
+                    For Each div As HtmlElement In divElement.GetElementsByTagName("div")
                         For Each aelement As HtmlElement In div.GetElementsByTagName("a")
                             searchitem.Title = aelement.InnerText
 
